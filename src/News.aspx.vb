@@ -134,8 +134,7 @@ Partial Class CP_News
                     imgname = "NewsImage_" & CStr(NewsID) & System.IO.Path.GetExtension(fupImage.PostedFile.FileName)
                     _imageResize.ResizeFromStream(Server.MapPath("../NewsImages/" & imgname), _max_width, fupImage.FileBytes)
                 End If
-                strDetail = "ABC Detail."
-                boNews.tblNews.InsertRow(NewsID, txtTitle.Text, strDetail, newsdate, "1", dateposted, "A", "F")
+                boNews.tblNews.InsertRow(NewsID, txtTitle.Text, strDetail, newsdate, "1", dateposted, imgname, "F")
 
             Else
 
