@@ -28,8 +28,8 @@ Public Class BO_News
         End Function
 
         Public Sub InsertRow(ByVal NewsID As Object, ByVal Heading As Object, ByVal Detail As Object, ByVal NewsDate As Object, ByVal IsActive As Object, ByVal DatePosted As Object, ByVal NewsImage As Object, ByVal Type As Object)
-            Execute("INSERT INTO tblNews (Heading, Detail, NewsDate, IsActive, DatePosted, NewsImage, Type, NewsID) VALUES (?, ?, ?, ?, ?, ?, ?, ?)",
-                    Heading, Detail, CDate(NewsDate), CBool(IsActive), CDate(DatePosted), NewsImage, Type, NewsID)
+            Execute("INSERT INTO tblNews (NewsID, Heading, Detail, NewsDate, IsActive, DatePosted, NewsImage, Type) VALUES (?, ?, ?, ?, ?, ?, ?, ?)",
+                    NewsID, Heading, Detail, CDate(NewsDate), CBool(IsActive), CDate(DatePosted), NewsImage, Type)
         End Sub
 
         Public Sub UpdateRow(ByVal NewsID As Object, ByVal Heading As Object, ByVal Detail As Object, ByVal NewsDate As Object, ByVal IsActive As Object, ByVal DatePosted As Object, ByVal NewsImage As Object, ByVal Type As Object, ByVal Original_NewsID As Object)

@@ -32,6 +32,7 @@ Public Class NewsPageTests
     <Fact>
     Public Sub InsertStoresTheItemAndItsResizedImage()
         SetRows("F", "N", "F")
+        Query("DELETE FROM tblNews WHERE NewsID = 1")
         Dim response As HttpResponseMessage = PostBack(GetPage(PageUrl), PageUrl, New Dictionary(Of String, String) From {
             {Field & "txtTitle", "Opening"}, {Field & "txtDetail", "First line" & vbCrLf & "Second line"},
             {Field & "txtDate", "25/12/2026"}, {Field & "txtPostedDate", "14/12/2026"}, {Field & "btnSubmit", "Insert"}}, Bitmap(800, 10))
@@ -52,6 +53,10 @@ Public Class NewsPageTests
         Dim response As HttpResponseMessage = PostBack(html, PageUrl & "?id=1", New Dictionary(Of String, String) From {{Field & "txtTitle", "Changed"}, {Field & "btnSubmit", "Update"}})
         Assert.Equal("/ControlPanel/News.aspx", response.Headers.Location.ToString())
         Assert.Equal({"Changed", "Line 1<br>Line 2", "image1.png"}, Query("SELECT Heading, Detail, NewsImage FROM tblNews WHERE NewsID = 1"))
+        ' A new image replaces the old one; one narrower than 500 px keeps its width.
+        PostBack(GetPage(PageUrl & "?id=1"), PageUrl & "?id=1", New Dictionary(Of String, String) From {{Field & "btnSubmit", "Update"}}, Bitmap(300, 10))
+        Assert.Equal({"NewsImage_1.bmp"}, Query("SELECT NewsImage FROM tblNews WHERE NewsID = 1"))
+        Assert.Equal(300, BitConverter.ToInt32(client.GetByteArrayAsync("http://127.0.0.1:8080/NewsImages/NewsImage_1.bmp").Result, 18))
     End Sub
 
     <Fact>
