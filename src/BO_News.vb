@@ -18,27 +18,25 @@ Public Class BO_News
         End Sub
 
         Public Function GetData() As DataTable
-            Return Fill(New OdbcCommand("SELECT * FROM tblNews ORDER BY NewsID", _owner.Connection))
+            Return Fill(Command("SELECT * FROM tblNews ORDER BY NewsID"))
         End Function
 
         Public Function GetDatabyKey(ByVal NewsID As Integer) As DataTable
-            Dim cmd As New OdbcCommand("SELECT * FROM tblNews WHERE NewsID = ?", _owner.Connection)
-            cmd.Parameters.AddWithValue("NewsID", NewsID)
-            Return Fill(cmd)
+            Return Fill(Command("SELECT * FROM tblNews WHERE NewsID = ?", NewsID))
         End Function
 
         Public Sub InsertRow(ByVal NewsID As Object, ByVal Heading As Object, ByVal Detail As Object, ByVal NewsDate As Object, ByVal IsActive As Object, ByVal DatePosted As Object, ByVal NewsImage As Object, ByVal Type As Object)
-            Execute("INSERT INTO tblNews (NewsID, Heading, Detail, NewsDate, IsActive, DatePosted, NewsImage, Type) VALUES (?, ?, ?, ?, ?, ?, ?, ?)",
-                    NewsID, Heading, Detail, CDate(NewsDate), CBool(IsActive), CDate(DatePosted), NewsImage, Type)
+            Command("INSERT INTO tblNews (NewsID, Heading, Detail, NewsDate, IsActive, DatePosted, NewsImage, Type) VALUES (?, ?, ?, ?, ?, ?, ?, ?)",
+                    NewsID, Heading, Detail, CDate(NewsDate), CBool(IsActive), CDate(DatePosted), NewsImage, Type).ExecuteNonQuery()
         End Sub
 
         Public Sub UpdateRow(ByVal NewsID As Object, ByVal Heading As Object, ByVal Detail As Object, ByVal NewsDate As Object, ByVal IsActive As Object, ByVal DatePosted As Object, ByVal NewsImage As Object, ByVal Type As Object, ByVal Original_NewsID As Object)
-            Execute("UPDATE tblNews SET Heading = ?, Detail = ?, NewsDate = ?, IsActive = ?, DatePosted = ?, NewsImage = ?, Type = ?, NewsID = ? WHERE NewsID = ?",
-                    Heading, Detail, CDate(NewsDate), CBool(IsActive), CDate(DatePosted), NewsImage, Type, NewsID, Original_NewsID)
+            Command("UPDATE tblNews SET Heading = ?, Detail = ?, NewsDate = ?, IsActive = ?, DatePosted = ?, NewsImage = ?, Type = ?, NewsID = ? WHERE NewsID = ?",
+                    Heading, Detail, CDate(NewsDate), CBool(IsActive), CDate(DatePosted), NewsImage, Type, NewsID, Original_NewsID).ExecuteNonQuery()
         End Sub
 
         Public Sub DeleteRow(ByVal NewsID As Object)
-            Execute("DELETE FROM tblNews WHERE NewsID = ?", NewsID)
+            Command("DELETE FROM tblNews WHERE NewsID = ?", NewsID).ExecuteNonQuery()
         End Sub
 
         Private Function Fill(ByVal cmd As OdbcCommand) As DataTable
@@ -48,12 +46,13 @@ Public Class BO_News
             Return dtb
         End Function
 
-        Private Sub Execute(ByVal sql As String, ByVal ParamArray values() As Object)
+        ' The statement on the page's connection, in its transaction once the page has begun one.
+        Private Function Command(ByVal sql As String, ByVal ParamArray values() As Object) As OdbcCommand
             Dim cmd As New OdbcCommand(sql, _owner.Connection, _owner.Transaction)
             For Each value As Object In values
                 cmd.Parameters.AddWithValue("p" & cmd.Parameters.Count, value)
             Next
-            cmd.ExecuteNonQuery()
-        End Sub
+            Return cmd
+        End Function
     End Class
 End Class

@@ -39,8 +39,7 @@ Public Class NewsPageTests
         Assert.Equal("/ControlPanel/News.aspx", response.Headers.Location.ToString())
         Assert.Equal({"Opening", "First line<br>Second line", "25/12/2026", "NewsImage_4.bmp", "F"},
                      Query("SELECT Heading, Detail, DATE_FORMAT(NewsDate, '%d/%m/%Y'), NewsImage, Type FROM tblNews WHERE NewsID = 4"))
-        Dim image As Byte() = client.GetByteArrayAsync("http://127.0.0.1:8080/NewsImages/NewsImage_4.bmp").Result
-        Assert.Equal(500, BitConverter.ToInt32(image, 18))
+        Assert.Equal(500, ImageWidth("NewsImage_4.bmp"))
     End Sub
 
     <Fact>
@@ -56,7 +55,7 @@ Public Class NewsPageTests
         ' A new image replaces the old one; one narrower than 500 px keeps its width.
         PostBack(GetPage(PageUrl & "?id=1"), PageUrl & "?id=1", New Dictionary(Of String, String) From {{Field & "btnSubmit", "Update"}}, Bitmap(300, 10))
         Assert.Equal({"NewsImage_1.bmp"}, Query("SELECT NewsImage FROM tblNews WHERE NewsID = 1"))
-        Assert.Equal(300, BitConverter.ToInt32(client.GetByteArrayAsync("http://127.0.0.1:8080/NewsImages/NewsImage_1.bmp").Result, 18))
+        Assert.Equal(300, ImageWidth("NewsImage_1.bmp"))
     End Sub
 
     <Fact>
@@ -123,6 +122,11 @@ Public Class NewsPageTests
 
     Private Function GetPage(ByVal url As String) As String
         Return client.GetStringAsync(url).Result
+    End Function
+
+    ' The width of a BMP image that the site serves from NewsImages/.
+    Private Function ImageWidth(ByVal name As String) As Integer
+        Return BitConverter.ToInt32(client.GetByteArrayAsync("http://127.0.0.1:8080/NewsImages/" & name).Result, 18)
     End Function
 
     Private Function ReadBody(ByVal response As HttpResponseMessage) As String
