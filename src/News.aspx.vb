@@ -46,6 +46,9 @@ Partial Class CP_News
 
                 Dim dtbTable As DataTable = New DataTable
                 dtbTable = boNews.tblNews.GetDatabyKey(NewsID)
+                If dtbTable.Rows.Count = 0 Then
+                    Response.Redirect("News.aspx")
+                End If
 
                 txtTitle.Text = dtbTable.Rows(0).Item("Heading").ToString
                 txtDetail.Text = Replace(dtbTable.Rows(0).Item("Detail").ToString, "<br>", vbCrLf)
