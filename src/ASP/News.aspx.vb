@@ -443,7 +443,7 @@ Public Class controlpanel_news_aspx
         ctrl.ID = "cbeConfirmDelete"
         ' The ID is resolved within the same row, so it must match the LinkButton's ID exactly. If
         ' the user declines the prompt, no postback happens.
-        DirectCast(ctrl, ExtenderControl).TargetControlID = "lnkDelete"
+        ctrl.TargetControlID = "lnkDelete"
         ctrl.ConfirmText = "Are you sure you want to delete record"
         Return ctrl
     End Function
