@@ -12,7 +12,7 @@ Partial Class CP_News
     Inherits System.Web.UI.Page
     Dim boNews As New BO_News
     Dim NewsID As Integer
-    Dim strAdminID As Integer
+    Dim AdminID As Integer
     Dim CompanyID As Integer
 
     Public conObj As New OdbcConnection(clsSmartUtility.GetConnectionString)
@@ -25,7 +25,7 @@ Partial Class CP_News
 
     Protected Sub Page_Init(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Init
 
-        strAdminID = Request.QueryString("AID")
+        AdminID = Request.QueryString("AID")
 
     End Sub
 
@@ -89,8 +89,6 @@ Partial Class CP_News
         boNews.Transaction = otran
         Try
 
-            Dim strRecord As String = ""
-
             NewsID = Convert.ToInt32((CType(row.FindControl("hidID"), HiddenField)).Value)
 
             boNews.tblNews.DeleteRow(NewsID)
@@ -112,7 +110,6 @@ Partial Class CP_News
 
     End Sub
     Protected Sub btnSubmit_Click(ByVal sender As Object, ByVal e As EventArgs)
-        Dim strRecord As String = ""
         Dim newsdate As String
         Dim dateposted As String
         Dim strDetail As String = txtDetail.Text.Replace(vbCrLf, "<br>")
